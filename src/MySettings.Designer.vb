@@ -171,3 +171,18 @@ Partial Friend NotInheritable Class MySettings
         End Set
     End Property
 End Class
+
+Namespace My
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute(),  _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute()>  _
+    Friend Module MySettingsProperty
+
+        Friend ReadOnly Property Settings() As Global.General_Ledger.MySettings
+            Get
+                Return Global.General_Ledger.MySettings.Default
+            End Get
+        End Property
+    End Module
+End Namespace

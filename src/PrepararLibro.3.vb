@@ -44,4 +44,29 @@ Partial Module PrepararLibro
             Exit While
         End While
     End Sub
+    Public Sub LimpiarLibro()
+        ' Limpieza turns the filters off itself, sheet by sheet.
+        seguir = True
+        While seguir = True
+            Call Limpieza()
+            Exit While
+        End While
+    End Sub
+    ''' <summary>
+    ''' Turns the active sheet's filter off, so that every row shows and is reached.
+    ''' </summary>
+    Public Sub Filtros()
+        Globals.ThisWorkbook.ActiveSheet.AutoFilterMode = False
+    End Sub
+    ''' <summary>
+    ''' Called before and after a step: a filtered sheet has its filter turned off for the step and set
+    ''' again on row 1 after it, with every row shown; a sheet without a filter ends without one.
+    ''' </summary>
+    Public Sub FiltrosFilas()
+        If Globals.ThisWorkbook.ActiveSheet.AutoFilterMode = True Then
+            Globals.ThisWorkbook.ActiveSheet.AutoFilterMode = False
+        Else
+            Globals.ThisWorkbook.ActiveSheet.Range("A1").AutoFilter()
+        End If
+    End Sub
 End Module

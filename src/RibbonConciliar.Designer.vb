@@ -210,13 +210,3 @@ Partial Class RibbonConciliar
     Friend WithEvents ButtonEliminarFilas As RibbonButton
     Friend WithEvents ButtonLimpiarHoja As RibbonButton
 End Class
-
-Partial Class ThisRibbonCollection
-
-    <System.Diagnostics.DebuggerNonUserCode()>
-    Friend ReadOnly Property RibbonConciliar() As RibbonConciliar
-        Get
-            Return Me.GetRibbon(Of RibbonConciliar)()
-        End Get
-    End Property
-End Class
