@@ -64,6 +64,15 @@ Module Sesion
     End Function
 
     ''' <summary>
+    ''' The shared Matching Rules dialog. It is read here rather than in a test's body: Mono sets up the
+    ''' module variables when it compiles a method that reads them, and they need the started workbook.
+    ''' </summary>
+    <Runtime.CompilerServices.MethodImpl(Runtime.CompilerServices.MethodImplOptions.NoInlining)>
+    Public Function Dialogo() As FormParametros
+        Return parametro
+    End Function
+
+    ''' <summary>
     ''' Pastes the rows into the sheet from row 2, as a user would.
     ''' </summary>
     Public Sub Pegar(hoja As String, ParamArray filas()() As Object)
@@ -82,17 +91,25 @@ Module Sesion
     Public Function Pulsar(boton As RibbonButton, ParamArray pasos() As Action(Of Form)) As List(Of String)
         Dim mensajes As New List(Of String)
         Dim siguientes As New Queue(Of Action(Of Form))(pasos)
+        Dim enEspera As Boolean
         Dim reloj As New Timer With {.Interval = 50}
         AddHandler reloj.Tick,
             Sub()
                 Dim dialogo = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(ventana) ventana.Visible AndAlso Not TypeOf ventana Is Proceso)
-                If dialogo Is Nothing Then Return
+                If dialogo Is Nothing OrElse enEspera Then Return
                 Dim texto = dialogo.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                 If texto IsNot Nothing Then mensajes.Add(CStr(texto.GetValue(dialogo)))
                 If siguientes.Count = 0 Then
                     dialogo.Close()
                 Else
-                    siguientes.Dequeue()(dialogo)
+                    ' The step is posted rather than run here: it may open a dialog of its own, and the
+                    ' timer does not tick while this handler runs.
+                    Dim paso = siguientes.Dequeue()
+                    enEspera = True
+                    dialogo.BeginInvoke(New Action(Sub()
+                                                       enEspera = False
+                                                       paso(dialogo)
+                                                   End Sub))
                 End If
             End Sub
         reloj.Start()
@@ -120,6 +137,15 @@ Module Sesion
         Using libro As New XLWorkbook(Documento)
             Dim celdas = libro.Worksheet(nombre)
             Return Enumerable.Range(1, celdas.LastRowUsed().RowNumber()).Select(Function(renglon) String.Join("|", columnas.Select(Function(campo) celdas.Cell(renglon, campo).GetFormattedString()))).ToArray()
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' The saved document's sheet names, in order.
+    ''' </summary>
+    Public Function Hojas() As String()
+        Using libro As New XLWorkbook(Documento)
+            Return libro.Worksheets.Select(Function(celdas) celdas.Name).ToArray()
         End Using
     End Function
 
