@@ -187,7 +187,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Sub
 
         Public Sub Move(After As Worksheet)
-            XL.Position = If(XL.Position < After.XL.Position, After.XL.Position, After.XL.Position + 1)
+            XL.Position = If(XL.Position <= After.XL.Position, After.XL.Position, After.XL.Position + 1)
         End Sub
 
         ''' <summary>
