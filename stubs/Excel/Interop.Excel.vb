@@ -157,7 +157,7 @@ Namespace Microsoft.Office.Interop.Excel
             XL = hoja
         End Sub
 
-        Public ReadOnly Property Application As Application
+        Friend ReadOnly Application As Application
 
         Public Property Name As String
             Get
