@@ -40,9 +40,9 @@ Public Class FormParametros
         If parametro.TextBoxTolerancia.Text = "" Then
             ValorTolerancia = 0
         Else
-            ' Double.Parse throws on text it cannot read, such as a lone separator, and nothing
-            ' here catches it.
-            ValorTolerancia = Double.Parse(parametro.TextBoxTolerancia.Text)
+            ' Text that Double.TryParse cannot read, such as a lone separator, is refused like a
+            ' value out of range.
+            If Not Double.TryParse(parametro.TextBoxTolerancia.Text, ValorTolerancia) Then ValorTolerancia = -1
         End If
 
         ' The accepted range is 0 to 1 inclusive. Setting Cancel keeps the focus in the box until
@@ -152,6 +152,9 @@ Public Class FormParametros
             parametro.TextBoxTolerancia.Text = "0.00"
             My.Settings.Text1 = Double.Parse(Me.TextBoxTolerancia.Text)
         Else
+            ' The dialog can close with text that cannot be read, such as a lone separator: the saved
+            ' tolerance takes its place.
+            If Not Double.TryParse(parametro.TextBoxTolerancia.Text, Nothing) Then parametro.TextBoxTolerancia.Text = My.Settings.Text1.ToString
             ValorTolerancia = formula.Round(Double.Parse(parametro.TextBoxTolerancia.Text), 2)
             ' Text1 keeps the parsed text, not the value from formula.Round.
             My.Settings.Text1 = Double.Parse(Me.TextBoxTolerancia.Text)
@@ -175,7 +178,7 @@ Public Class FormParametros
 
         Me.TextBoxTolerancia.Text = My.Settings.Text1.ToString
         ' Shows two decimals, for example 0.5 appears as "0.50".
-        Me.TextBoxTolerancia.Text = Format(Val(Me.TextBoxTolerancia.Text), "#,##0.00")
+        Me.TextBoxTolerancia.Text = Format(CDbl(Me.TextBoxTolerancia.Text), "#,##0.00")
     End Sub
 
 End Class

@@ -102,18 +102,20 @@ Partial Module PrepararLibro
                         ' Value = Nothing also matches 0 and the empty string, so for numeric
                         ' cells this first test already covers the three ElseIf cases. Together
                         ' they delete a row when E and F are each blank or zero. And is not
-                        ' short-circuited, so both cells are always read.
+                        ' short-circuited, so both cells are always read. Text that is not a
+                        ' number, such as a dash, is never zero: IsNumeric keeps it from the
+                        ' compare with 0, which cannot convert it.
                         If Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = Nothing And Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = Nothing Then
                             ' The whole row is deleted, not just E and F.
                             seleccion = Globals.ThisWorkbook.ActiveSheet.Cells(i, 5)
                             seleccion.EntireRow.Delete()
-                        ElseIf Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = 0 And Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = 0 Then
+                        ElseIf (IsNumeric(Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value) AndAlso Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = 0) And (IsNumeric(Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value) AndAlso Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = 0) Then
                             seleccion = Globals.ThisWorkbook.ActiveSheet.Cells(i, 5)
                             seleccion.EntireRow.Delete()
-                        ElseIf Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = Nothing And Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = 0 Then
+                        ElseIf Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = Nothing And (IsNumeric(Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value) AndAlso Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = 0) Then
                             seleccion = Globals.ThisWorkbook.ActiveSheet.Cells(i, 5)
                             seleccion.EntireRow.Delete()
-                        ElseIf Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = 0 And Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = Nothing Then
+                        ElseIf (IsNumeric(Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value) AndAlso Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = 0) And Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = Nothing Then
                             seleccion = Globals.ThisWorkbook.ActiveSheet.Cells(i, 5)
                             seleccion.EntireRow.Delete()
                         End If
@@ -168,13 +170,13 @@ Partial Module PrepararLibro
                         If Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = Nothing And Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = Nothing Then
                             seleccion = Globals.ThisWorkbook.ActiveSheet.Cells(i, 5)
                             seleccion.EntireRow.Delete()
-                        ElseIf Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = 0 And Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = 0 Then
+                        ElseIf (IsNumeric(Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value) AndAlso Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = 0) And (IsNumeric(Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value) AndAlso Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = 0) Then
                             seleccion = Globals.ThisWorkbook.ActiveSheet.Cells(i, 5)
                             seleccion.EntireRow.Delete()
-                        ElseIf Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = Nothing And Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = 0 Then
+                        ElseIf Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = Nothing And (IsNumeric(Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value) AndAlso Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = 0) Then
                             seleccion = Globals.ThisWorkbook.ActiveSheet.Cells(i, 5)
                             seleccion.EntireRow.Delete()
-                        ElseIf Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = 0 And Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = Nothing Then
+                        ElseIf (IsNumeric(Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value) AndAlso Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = 0) And Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = Nothing Then
                             seleccion = Globals.ThisWorkbook.ActiveSheet.Cells(i, 5)
                             seleccion.EntireRow.Delete()
                         End If
@@ -224,13 +226,13 @@ Partial Module PrepararLibro
                         If Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = Nothing And Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = Nothing Then
                             seleccion = Globals.ThisWorkbook.ActiveSheet.Cells(i, 5)
                             seleccion.EntireRow.Delete()
-                        ElseIf Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = 0 And Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = 0 Then
+                        ElseIf (IsNumeric(Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value) AndAlso Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = 0) And (IsNumeric(Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value) AndAlso Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = 0) Then
                             seleccion = Globals.ThisWorkbook.ActiveSheet.Cells(i, 5)
                             seleccion.EntireRow.Delete()
-                        ElseIf Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = Nothing And Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = 0 Then
+                        ElseIf Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = Nothing And (IsNumeric(Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value) AndAlso Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = 0) Then
                             seleccion = Globals.ThisWorkbook.ActiveSheet.Cells(i, 5)
                             seleccion.EntireRow.Delete()
-                        ElseIf Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = 0 And Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = Nothing Then
+                        ElseIf (IsNumeric(Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value) AndAlso Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = 0) And Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = Nothing Then
                             seleccion = Globals.ThisWorkbook.ActiveSheet.Cells(i, 5)
                             seleccion.EntireRow.Delete()
                         End If
@@ -279,13 +281,13 @@ Partial Module PrepararLibro
                         If Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = Nothing And Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = Nothing Then
                             seleccion = Globals.ThisWorkbook.ActiveSheet.Cells(i, 5)
                             seleccion.EntireRow.Delete()
-                        ElseIf Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = 0 And Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = 0 Then
+                        ElseIf (IsNumeric(Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value) AndAlso Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = 0) And (IsNumeric(Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value) AndAlso Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = 0) Then
                             seleccion = Globals.ThisWorkbook.ActiveSheet.Cells(i, 5)
                             seleccion.EntireRow.Delete()
-                        ElseIf Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = Nothing And Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = 0 Then
+                        ElseIf Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = Nothing And (IsNumeric(Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value) AndAlso Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = 0) Then
                             seleccion = Globals.ThisWorkbook.ActiveSheet.Cells(i, 5)
                             seleccion.EntireRow.Delete()
-                        ElseIf Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = 0 And Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = Nothing Then
+                        ElseIf (IsNumeric(Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value) AndAlso Globals.ThisWorkbook.ActiveSheet.Cells(i, 5).Value = 0) And Globals.ThisWorkbook.ActiveSheet.Cells(i, 6).Value = Nothing Then
                             seleccion = Globals.ThisWorkbook.ActiveSheet.Cells(i, 5)
                             seleccion.EntireRow.Delete()
                         End If

@@ -153,12 +153,14 @@ Public Class RibbonConciliar
 
             FaltaHojas()
 
-        End Try
+        Finally
 
-        Globals.ThisWorkbook.Application.ScreenUpdating = True
-        Globals.ThisWorkbook.Application.Calculation = XlCalculation.xlCalculationAutomatic
-        Globals.ThisWorkbook.Application.EnableEvents = True
-        Globals.ThisWorkbook.Application.DisplayAlerts = True
+            Globals.ThisWorkbook.Application.ScreenUpdating = True
+            Globals.ThisWorkbook.Application.Calculation = XlCalculation.xlCalculationAutomatic
+            Globals.ThisWorkbook.Application.EnableEvents = True
+            Globals.ThisWorkbook.Application.DisplayAlerts = True
+
+        End Try
 
     End Sub
 
@@ -177,12 +179,14 @@ Public Class RibbonConciliar
 
             FaltaHojas()
 
-        End Try
+        Finally
 
-        Globals.ThisWorkbook.Application.ScreenUpdating = True
-        Globals.ThisWorkbook.Application.Calculation = XlCalculation.xlCalculationAutomatic
-        Globals.ThisWorkbook.Application.EnableEvents = True
-        Globals.ThisWorkbook.Application.DisplayAlerts = True
+            Globals.ThisWorkbook.Application.ScreenUpdating = True
+            Globals.ThisWorkbook.Application.Calculation = XlCalculation.xlCalculationAutomatic
+            Globals.ThisWorkbook.Application.EnableEvents = True
+            Globals.ThisWorkbook.Application.DisplayAlerts = True
+
+        End Try
 
     End Sub
 
@@ -193,12 +197,18 @@ Public Class RibbonConciliar
         Globals.ThisWorkbook.Application.EnableEvents = False
         Globals.ThisWorkbook.Application.DisplayAlerts = False
 
-        PrepararLibro.EliminarFilasVacias()
+        Try
 
-        Globals.ThisWorkbook.Application.ScreenUpdating = True
-        Globals.ThisWorkbook.Application.Calculation = XlCalculation.xlCalculationAutomatic
-        Globals.ThisWorkbook.Application.EnableEvents = True
-        Globals.ThisWorkbook.Application.DisplayAlerts = True
+            PrepararLibro.EliminarFilasVacias()
+
+        Finally
+
+            Globals.ThisWorkbook.Application.ScreenUpdating = True
+            Globals.ThisWorkbook.Application.Calculation = XlCalculation.xlCalculationAutomatic
+            Globals.ThisWorkbook.Application.EnableEvents = True
+            Globals.ThisWorkbook.Application.DisplayAlerts = True
+
+        End Try
 
     End Sub
 

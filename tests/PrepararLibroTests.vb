@@ -16,6 +16,15 @@ Public Class PrepararLibroTests
                     Assert.Equal({"List", "General Ledger"}, Hojas())
                     Assert.Equal({"DATE|NR.|TYPE|DESCRIPTION|DEBIT|CREDIT|BALANCE|REFERENCE 1|REFERENCE 2"}, Hoja("General Ledger", 1, 2, 3, 4, 5, 6, 7, 8, 9))
                     Assert.Equal({"REFERENCE/LIST 1|REFERENCE/LIST 2"}, Hoja("List", 1, 2))
+                End Sub,
+                Sub()
+                    ' Without a List sheet the clearing fails, and Excel's settings come back all the same.
+                    Dim cinta = Abrir()
+                    Globals.ThisWorkbook.Worksheets("List").Delete()
+                    Assert.ThrowsAny(Of Exception)(Function() Pulsar(cinta.ButtonLimpiar))
+                    Dim excel = Globals.ThisWorkbook.Application
+                    Assert.True(excel.ScreenUpdating And excel.EnableEvents And excel.DisplayAlerts)
+                    Assert.Equal(Microsoft.Office.Interop.Excel.XlCalculation.xlCalculationAutomatic, excel.Calculation)
                 End Sub)
     End Sub
 
@@ -41,7 +50,8 @@ Public Class PrepararLibroTests
                           {#1/5/2026#, 1, "INV", "Invoice", 100},
                           {#1/6/2026#, 2, "NOTE", "No amounts"},
                           {#1/7/2026#, 3, "ADJ", "Zero", 0, 0},
-                          {#1/8/2026#, 4, "PAY", "Payment", Nothing, 50})
+                          {#1/8/2026#, 4, "PAY", "Payment", Nothing, 50},
+                          {#1/9/2026#, 5, "NOTE", "Dash", "-"})
                     Pegar("List", {"ACME"}, {}, {Nothing, "North"})
                     Dim mayor = Globals.ThisWorkbook.Worksheets("General Ledger")
                     mayor.Range("A1").AutoFilter()
@@ -53,7 +63,7 @@ Public Class PrepararLibroTests
                     Assert.Empty(Pulsar(cinta.ButtonEliminarFilas))
                     Assert.False(Globals.ThisWorkbook.Worksheets("List").AutoFilterMode)
                     Globals.ThisWorkbook.Save()
-                    Assert.Equal({"NR.|DEBIT|CREDIT", "1|100.00|0.00", "4|0.00|50.00"}, Hoja("General Ledger", 2, 5, 6))
+                    Assert.Equal({"NR.|DEBIT|CREDIT", "1|100.00|0.00", "4|0.00|50.00", "5|-|0.00"}, Hoja("General Ledger", 2, 5, 6))
                     Assert.Equal({"REFERENCE/LIST 1|REFERENCE/LIST 2", "ACME|0", "0|North"}, Hoja("List", 1, 2))
                 End Sub)
     End Sub

@@ -41,12 +41,19 @@ Module Sesion
 
         Public Sub Ejecutar(accion As CrossAppDomainDelegate)
             Try
+                ' An error in a window's handler is kept for Pulsar, rather than shown in Mono's error window.
+                AddHandler Application.ThreadException, Sub(origen, evento) fallo = evento.Exception
                 accion()
             Catch ex As Exception
                 Throw New Exception(ex.ToString())
             End Try
         End Sub
     End Class
+
+    ''' <summary>
+    ''' The error that a window's handler threw during the start, if any.
+    ''' </summary>
+    Private fallo As Exception
 
     Public ReadOnly Property Documento As String
         Get
@@ -97,6 +104,8 @@ Module Sesion
             Sub()
                 Dim dialogo = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(ventana) ventana.Visible AndAlso Not TypeOf ventana Is Proceso)
                 If dialogo Is Nothing OrElse enEspera Then Return
+                ' After an error the dialog is let go without closing it, which may fail again.
+                If fallo IsNot Nothing Then dialogo.Dispose() : Return
                 Dim texto = dialogo.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                 If texto IsNot Nothing Then mensajes.Add(CStr(texto.GetValue(dialogo)))
                 If siguientes.Count = 0 Then
@@ -118,6 +127,7 @@ Module Sesion
         Finally
             reloj.Dispose()
         End Try
+        Assert.Null(fallo)
         Assert.Empty(siguientes)
         Return mensajes
     End Function
